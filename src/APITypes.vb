@@ -220,7 +220,7 @@ Public Class APITypes
     Public Enum AttrEvalTypes
         Check = 0
         SuccessReply = 1
-        FailureReply = 1
+        FailureReply = 2
         Informational = 3
         DHCPSuccessReply = 4
         DHCPFailureReply = 5
